@@ -14,6 +14,7 @@ Namespace ASP
     ''' </summary>
     Public Class pharmacystore_storeopeningstockentry_aspx
         Inherits Global.PharmacyStore_StoreOpeningStockEntry
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These shared fields are filled once per application domain by the first instance and
@@ -1587,7 +1588,6 @@ Namespace ASP
             ' and the item header always come back from server state.
             ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControl__control9))
             ctrl.ID = "UpdatePanel1"
-            CType(ctrl, IAttributeAccessor).SetAttribute("style", ";height:100%")
             Return ctrl
         End Function
 
@@ -1662,7 +1662,6 @@ Namespace ASP
             Me.UpdatePanel2 = ctrl
             ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControl__control72))
             ctrl.ID = "UpdatePanel2"
-            CType(ctrl, IAttributeAccessor).SetAttribute("style", "height: 100%")
             Me.__BuildControl__control73(ctrl.Triggers)
             Return ctrl
         End Function
