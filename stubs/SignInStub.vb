@@ -13,6 +13,10 @@ Public Class SignInStub
     End Property
 
     Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
+        If String.IsNullOrEmpty(context.Request.QueryString("UserCode")) Then
+            context.Response.Write("Sign-in stand-in: give UserCode, StoreCounter, HoCode and ReturnUrl in the query string.")
+            Return
+        End If
         For Each _key In {"UserCode", "StoreCounter", "HoCode"}
             context.Session(_key) = context.Request.QueryString(_key)
         Next
