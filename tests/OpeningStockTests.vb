@@ -110,6 +110,7 @@ Public Class OpeningStockTests
     Public Sub OpenInAStoreWhoseMonthlyProcessRanWarnsAndLocksEntry()
         Dim page = OpenItem("A001", "T2")
         Assert.Equal({"Warning: Monthly stock processed, Cannot enter opening stock"}, page.Messages())
+        Assert.DoesNotMatch("\)Sys\.Application", page.Html)
         Assert.All({"txtOpeningDate", "txtSupplier", "txtBatchNo", "txtExpDate", "txtQty", "ddlRateUnit", "txtRate", "ddlMrpUnit", "txtOriginalMrp", "txtMrp", "txtTax", "imgAdd", "imgclear", "btSave"},
                    Sub(id) Assert.True(page.IsDisabled(id), id))
         Assert.False(OpenItem("A001").IsDisabled("txtSupplier"))

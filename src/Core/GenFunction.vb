@@ -27,10 +27,11 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ''' <summary>
         ''' Runs the script in the browser after the full or partial postback. Each call gets its own
-        ''' key, so every script registered in one request runs, in order.
+        ''' key, so every script registered in one request runs, in order. Each is ended with a
+        ''' semicolon, as Mono writes the startup scripts of a full page one after another.
         ''' </summary>
         Public Sub RunScript(ByVal page As Page, ByVal script As String, ByVal flag As Boolean)
-            ScriptManager.RegisterStartupScript(page, page.GetType(), Guid.NewGuid().ToString(), script, True)
+            ScriptManager.RegisterStartupScript(page, page.GetType(), Guid.NewGuid().ToString(), script & ";", True)
         End Sub
 
         ''' <summary>
