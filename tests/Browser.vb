@@ -28,17 +28,19 @@ Public Class Browser
         Html = response.Content.ReadAsStringAsync().Result
     End Sub
 
-    ''' <summary>Sets the field whose name ends with the given control id, for the next click.</summary>
-    Public Sub Type(ByVal id As String, ByVal value As String)
-        _typed(id) = value
+    ''' <summary>
+    ''' Sets, for the next click, each "id=value": the field whose name ends with the control id.
+    ''' </summary>
+    Public Sub Type(ByVal ParamArray fields() As String)
+        For Each field In fields
+            _typed(field.Split("="c)(0)) = field.Split("="c)(1)
+        Next
     End Sub
 
     ''' <summary>Fills the entry row with a valid entry of supplier SU03, batch and tax TX01.</summary>
     Public Sub TypeEntry(ByVal batchNo As String, ByVal qty As String)
-        For Each field In {"txtSupplier=Medline Traders", "hdnSuppCode=SU03", "txtBatchNo=" & batchNo, "txtExpDate=31/12/2027", "txtQty=" & qty,
-                           "txtRate=2", "txtOriginalMrp=3", "txtMrp=3", "txtTax=Gst 5%", "hidFtaxTypeCode=TX01"}
-            Type(field.Split("="c)(0), field.Split("="c)(1))
-        Next
+        Type("txtSupplier=Medline Traders", "hdnSuppCode=SU03", "txtBatchNo=" & batchNo, "txtExpDate=31/12/2027", "txtQty=" & qty,
+             "txtRate=2", "txtOriginalMrp=3", "txtMrp=3", "txtTax=Gst 5%", "hidFtaxTypeCode=TX01")
     End Sub
 
     ''' <summary>Posts the form back through the index-th button whose name ends with the id.</summary>
