@@ -268,7 +268,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     objOpStock.ExpDate = _realDate_
 
                     ' Label text converts implicitly to Double. Non-numeric text throws, the Catch
-                    ' logs it and nothing is saved.
+                    ' logs it, shows an error and nothing is saved.
                     objOpStock.Qty = QtyAndRateTypeConvertion(CType(rptSupplier.Items(i).FindControl("lblQty"), Label).Text, _
                                                            CType(rptSupplier.Items(i).FindControl("hdnRateUnit"), HtmlInputHidden).Value, _
                                                            CType(lblPack.Text(), Integer), _
@@ -360,6 +360,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
             Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & _
                    ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Error','There is an Error')", False)
         End Try
     End Sub
 
@@ -774,7 +775,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     ' A supplier and batch pair may appear only once. The row being edited is
                     ' excluded through its SlNo. A new entry has an empty hdnSlno, which matches
                     ' no row.
-                    If _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' and BatchNo='" & CType(_btnAdd.FindControl("txtBatchNo"), HtmlInputText).Value.Trim & "' and SlNo<>'" & CType(_btnAdd.FindControl("hdnSlno"), HtmlInputHidden).Value.Trim & "'  ").Count > 0 Then
+                    If _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' and BatchNo='" & CType(_btnAdd.FindControl("txtBatchNo"), HtmlInputText).Value.Trim.Replace("'", "''") & "' and SlNo<>'" & CType(_btnAdd.FindControl("hdnSlno"), HtmlInputHidden).Value.Trim & "'  ").Count > 0 Then
 
                         _genFun.RunScript(Me, "ShowError('Warning','Batch Already Exist');", True)
                         CType(_btnAdd.FindControl("txtBatchNo"), HtmlInputText).Focus()
@@ -829,7 +830,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
                     ' A row from NewRow has an SlNo not yet in the table and is appended here. An
                     ' edited row already belongs to the table and needs no add.
-                    If _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' AND Removed=1").Count <> 0 Then
+                    If _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' AND Removed=1").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Then
                         _dtRepeater.Rows.Add((_drwrow))
                     ElseIf _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'  AND Removed=1").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Then
                         _dtRepeater.Rows.Add((_drwrow))
@@ -942,6 +943,11 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                             _drwrow.Item("Mrp") = CType(_RptSupplierItem.Items(i).FindControl("lblMrp"), Label).Text
                             _drwrow.Item("Tax") = CType(_RptSupplierItem.Items(i).FindControl("lblTax"), Label).Text
                             _drwrow.Item("TaxId") = CType(_RptSupplierItem.Items(i).FindControl("hdnTaxcode"), HtmlInputHidden).Value
+                            _drwrow.Item("PurTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidPurTaxPer"), HtmlInputHidden).Value
+                            _drwrow.Item("SalTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidSaleTaxPer"), HtmlInputHidden).Value
+                            _drwrow.Item("MrpTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidMrpTaxPer"), HtmlInputHidden).Value
+                            _drwrow.Item("TaxAlias") = CType(_RptSupplierItem.Items(i).FindControl("hidAlias"), HtmlInputHidden).Value
+                            _drwrow.Item("FreeQtyTaxReq") = CType(_RptSupplierItem.Items(i).FindControl("hidFreeQtyTaxRequired"), HtmlInputHidden).Value
                             _drwrow.Item("ITC_DOCNO") = CType(_RptSupplierItem.Items(i).FindControl("hdnDocNo"), HtmlInputHidden).Value
                             _drwrow.Item("Saved") = CType(_RptSupplierItem.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
                             _drwrow.Item("ISEDITABLE") = CType(_RptSupplierItem.Items(i).FindControl("hidEditable"), HtmlInputHidden).Value
@@ -973,7 +979,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     ' above. When no live row remains they are 0, and these lines clear the
                     ' totals.
                     lblStock.Text = OpStock
-                    lblValue.Text = OpValue
+                    lblValue.Text = String.Format("{0:F" & ADecimal & "}", OpValue)
 
                     _RptSupplierItem = Nothing
             End Select

@@ -71,6 +71,15 @@ Public Class OpeningStockTests
         Assert.Equal({"A1", "A2"}, page.Texts("lblBatchNo"))
         Assert.Equal({"100", "70"}, page.Texts("lblQty"))
         Assert.Equal({"170"}, page.Texts("lblStock"))
+        ' A removed row of the same supplier does not stop the edit.
+        page.TypeEntry("A3", "10")
+        page.Type("txtSupplier=Cable Pharma Distributors", "hdnSuppCode=SU02")
+        page.Click("imgAdd")
+        page.Click("imgDelete", 2)
+        page.Click("imgEdit", 1)
+        page.Type("txtQty=60")
+        page.Click("imgAdd")
+        Assert.Equal({"100", "60"}, page.Texts("lblQty"))
     End Sub
 
     <Fact>
@@ -81,7 +90,7 @@ Public Class OpeningStockTests
         page.Click("imgDelete", 2)
         Assert.Equal({"A1", "A2"}, page.Texts("lblBatchNo"))
         Assert.Equal({"150"}, page.Texts("lblStock"))
-        Assert.Equal({"250"}, page.Texts("lblValue"))
+        Assert.Equal({"250.00"}, page.Texts("lblValue"))
     End Sub
 
     <Fact>
