@@ -1110,11 +1110,11 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
     ''' <summary>
     ''' Converts an entered quantity or rate to the single-unit basis. For "QTY" it multiplies: 2
-    ''' boxes with PcakQty 10 and BoxQty 5 give 100 units. For "RATE" it divides: 500 per box with
-    ''' the same counts gives 10 per unit. An unknown valType or ConvertionFor returns 0. PcakQty
+    ''' boxes with PackQty 10 and BoxQty 5 give 100 units. For "RATE" it divides: 500 per box with
+    ''' the same counts gives 10 per unit. An unknown valType or ConvertionFor returns 0. PackQty
     ''' and BoxQty must be non-zero for "B" and "P" rates.
     ''' </summary>
-    Private Function QtyAndRateTypeConvertion(ByVal value As Double, ByVal valType As String, PcakQty As Integer, BoxQty As Integer, ConvertionFor As String) As Double
+    Private Function QtyAndRateTypeConvertion(ByVal value As Double, ByVal valType As String, PackQty As Integer, BoxQty As Integer, ConvertionFor As String) As Double
         Dim rslt As Double = 0.0
 
         ' The decimal settings are reloaded here because page fields start at zero on every
@@ -1130,9 +1130,9 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
         If ConvertionFor.ToUpper = "QTY" Then
             Select Case valType
                 Case "B"
-                    rslt = (value * PcakQty * BoxQty)
+                    rslt = (value * PackQty * BoxQty)
                 Case "P"
-                    rslt = (value * PcakQty)
+                    rslt = (value * PackQty)
                 Case "N"
                     rslt = value
             End Select
@@ -1143,9 +1143,9 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     ' FormatNumber rounds to InveDecimal places, keeps a leading zero and adds no
                     ' grouping, and the text converts back to Double. With InveDecimal 2, 10 / 3
                     ' gives 3.33.
-                    rslt = FormatNumber(value / PcakQty / BoxQty, InveDecimal, TriState.True, TriState.False, TriState.False)
+                    rslt = FormatNumber(value / PackQty / BoxQty, InveDecimal, TriState.True, TriState.False, TriState.False)
                 Case "P"
-                    rslt = FormatNumber(value / PcakQty, InveDecimal, TriState.True, TriState.False, TriState.False)
+                    rslt = FormatNumber(value / PackQty, InveDecimal, TriState.True, TriState.False, TriState.False)
                 Case "N"
                     rslt = FormatNumber(value, InveDecimal, TriState.True, TriState.False, TriState.False)
             End Select
