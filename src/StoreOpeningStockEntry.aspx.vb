@@ -613,89 +613,89 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
 
                     ' The footer item holds the entry fields.
-                    Dim _btn As Control = rptSupplier.Controls(rptSupplier.Controls.Count - 1).Controls(0)
-                    If CType(_btn.FindControl("hdnSuppCode"), HtmlInputHidden).Value = "" Then
+                    Dim _footer As Control = rptSupplier.Controls(rptSupplier.Controls.Count - 1).Controls(0)
+                    If CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value = "" Then
                         _genFun.RunScript(Me, "ShowError('Warning','Supplier name Cannot be Blank');", False)
-                        CType(_btn.FindControl("txtSupplier"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtSupplier"), HtmlInputText).Focus()
                         Exit Sub
                     End If
 
                     If hdnBatchReqd.Value = "Y" Then
-                        If CType(_btn.FindControl("txtBatchNo"), HtmlInputText).Value.Trim.Length = 0 Then
+                        If CType(_footer.FindControl("txtBatchNo"), HtmlInputText).Value.Trim.Length = 0 Then
                             _genFun.RunScript(Me, "ShowError('Warning','Batch Cannot be Empty');", False)
-                            CType(_btn.FindControl("txtBatchNo"), HtmlInputText).Focus()
+                            CType(_footer.FindControl("txtBatchNo"), HtmlInputText).Focus()
                             Exit Sub
                         End If
-                        If CType(_btn.FindControl("txtExpDate"), HtmlInputText).Value.Trim.Length = 0 Then
+                        If CType(_footer.FindControl("txtExpDate"), HtmlInputText).Value.Trim.Length = 0 Then
                             _genFun.RunScript(Me, "ShowError('Warning','Expiry Date Cannot be Empty');", False)
-                            CType(_btn.FindControl("txtExpDate"), HtmlInputText).Focus()
+                            CType(_footer.FindControl("txtExpDate"), HtmlInputText).Focus()
                             Exit Sub
                         End If
                     End If
 
 
-                    If CType(_btn.FindControl("txtQty"), HtmlInputText).Value.Trim.Length = 0 Then
+                    If CType(_footer.FindControl("txtQty"), HtmlInputText).Value.Trim.Length = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Item Qty Cannot be Blank');", False)
-                        CType(_btn.FindControl("txtQty"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtQty"), HtmlInputText).Focus()
                         Exit Sub
                     End If
                     ' Val reads only the leading number. "abc" gives 0 and is rejected, while
                     ' "12abc" gives 12.
-                    If Val(CType(_btn.FindControl("txtQty"), HtmlInputText).Value) = 0 Then
+                    If Val(CType(_footer.FindControl("txtQty"), HtmlInputText).Value) = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Item Qty or Loose Qty Cannot be Zero');", False)
-                        CType(_btn.FindControl("txtQty"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtQty"), HtmlInputText).Focus()
                         Exit Sub
                     End If
-                    If CType(_btn.FindControl("txtRate"), HtmlInputText).Value.Trim.Length = 0 Then
+                    If CType(_footer.FindControl("txtRate"), HtmlInputText).Value.Trim.Length = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Item Purchase Rate cannot be Blank');", False)
-                        CType(_btn.FindControl("txtRate"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtRate"), HtmlInputText).Focus()
                         Exit Sub
                     End If
 
-                    If Val(CType(_btn.FindControl("txtRate"), HtmlInputText).Value) = 0 Then
+                    If Val(CType(_footer.FindControl("txtRate"), HtmlInputText).Value) = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Item Purchase Rate should be greater than Zero ');", False)
-                        CType(_btn.FindControl("txtRate"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtRate"), HtmlInputText).Focus()
                         Exit Sub
                     End If
-                    If CType(_btn.FindControl("txtOriginalMrp"), HtmlInputText).Value.Trim.Length = 0 Then
+                    If CType(_footer.FindControl("txtOriginalMrp"), HtmlInputText).Value.Trim.Length = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Item MRP cannot be Blank');", False)
-                        CType(_btn.FindControl("txtOriginalMrp"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtOriginalMrp"), HtmlInputText).Focus()
                         Exit Sub
                     End If
 
-                    If Val(CType(_btn.FindControl("txtOriginalMrp"), HtmlInputText).Value) = 0 Then
+                    If Val(CType(_footer.FindControl("txtOriginalMrp"), HtmlInputText).Value) = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Item MRP should be greater than Zero ');", False)
-                        CType(_btn.FindControl("txtOriginalMrp"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtOriginalMrp"), HtmlInputText).Focus()
                         Exit Sub
                     End If
                     ' Compares the numbers as entered, without converting between the rate unit
                     ' and the MRP unit.
-                    If Val(CType(_btn.FindControl("txtOriginalMrp"), HtmlInputText).Value) < Val(CType(_btn.FindControl("txtRate"), HtmlInputText).Value) Then
+                    If Val(CType(_footer.FindControl("txtOriginalMrp"), HtmlInputText).Value) < Val(CType(_footer.FindControl("txtRate"), HtmlInputText).Value) Then
                         _genFun.RunScript(Me, "ShowError('Warning','MRP  should be greater than Purchase Rate ');", False)
-                        CType(_btn.FindControl("txtOriginalMrp"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtOriginalMrp"), HtmlInputText).Focus()
                         Exit Sub
                     End If
-                    If CType(_btn.FindControl("txtMrp"), HtmlInputText).Value.Trim.Length = 0 Then
+                    If CType(_footer.FindControl("txtMrp"), HtmlInputText).Value.Trim.Length = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Item MRP cannot be Blank');", False)
-                        CType(_btn.FindControl("txtMrp"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtMrp"), HtmlInputText).Focus()
                         Exit Sub
                     End If
-                    If Val(CType(_btn.FindControl("txtMrp"), HtmlInputText).Value) = 0 Then
+                    If Val(CType(_footer.FindControl("txtMrp"), HtmlInputText).Value) = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Item MRP should be greater than Zero ');", False)
-                        CType(_btn.FindControl("txtMrp"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtMrp"), HtmlInputText).Focus()
                         Exit Sub
                     End If
-                    If Val(CType(_btn.FindControl("txtMrp"), HtmlInputText).Value) < Val(CType(_btn.FindControl("txtRate"), HtmlInputText).Value) Then
+                    If Val(CType(_footer.FindControl("txtMrp"), HtmlInputText).Value) < Val(CType(_footer.FindControl("txtRate"), HtmlInputText).Value) Then
                         _genFun.RunScript(Me, "ShowError('Warning','Selling price should be greater than purchase rate');", False)
-                        CType(_btn.FindControl("txtMrp"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtMrp"), HtmlInputText).Focus()
                         _genFun.RunScript(Me, "$('#rptSupplier_txtMrp').select();", True)
                         Exit Sub
                     End If
 
 
-                    If CType(_btn.FindControl("hidFtaxTypeCode"), HtmlInputHidden).Value = "" Then
+                    If CType(_footer.FindControl("hidFtaxTypeCode"), HtmlInputHidden).Value = "" Then
                         _genFun.RunScript(Me, "ShowError('Warning','Tax Cannot be Blank');", False)
-                        CType(_btn.FindControl("txtTax"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtTax"), HtmlInputText).Focus()
                         Exit Sub
                     End If
 
@@ -704,17 +704,15 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     If hdnBatchReqd.Value = "Y" Then
                         ' The expiry format is checked only when batches are required. Otherwise
                         ' the text is kept unparsed.
-                        If Len(Trim(CType(_btn.FindControl("txtExpDate"), HtmlInputText).Value)) > 0 Then
-                            If Not _genFun.ConvertToDate(CType(_btn.FindControl("txtExpDate"), HtmlInputText).Value.Trim(), _expdate, "dd/MM/yyyy") Then
+                        If Len(Trim(CType(_footer.FindControl("txtExpDate"), HtmlInputText).Value)) > 0 Then
+                            If Not _genFun.ConvertToDate(CType(_footer.FindControl("txtExpDate"), HtmlInputText).Value.Trim(), _expdate, "dd/MM/yyyy") Then
                                 _genFun.RunScript(Me, "ShowError('Warning','Invalid Date ');", True)
-                                CType(_btn.FindControl("txtExpDate"), HtmlInputText).Focus()
+                                CType(_footer.FindControl("txtExpDate"), HtmlInputText).Focus()
                                 Exit Sub
                             End If
                         End If
                     End If
 
-
-                    _btn = Nothing
 
                     Dim _RptSupplierItem As Repeater = Me.rptSupplier
 
@@ -769,16 +767,13 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
                     _RptSupplierItem = Nothing
 
-                    Dim _btnAdd As Control
-                    _btnAdd = rptSupplier.Controls(rptSupplier.Controls.Count - 1).Controls(0)
-
                     ' A supplier and batch pair may appear only once. The row being edited is
                     ' excluded through its SlNo. A new entry has an empty hdnSlno, which matches
                     ' no row.
-                    If _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' and BatchNo='" & CType(_btnAdd.FindControl("txtBatchNo"), HtmlInputText).Value.Trim.Replace("'", "''") & "' and SlNo<>'" & CType(_btnAdd.FindControl("hdnSlno"), HtmlInputHidden).Value.Trim & "'  ").Count > 0 Then
+                    If _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' and BatchNo='" & CType(_footer.FindControl("txtBatchNo"), HtmlInputText).Value.Trim.Replace("'", "''") & "' and SlNo<>'" & CType(_footer.FindControl("hdnSlno"), HtmlInputHidden).Value.Trim & "'  ").Count > 0 Then
 
                         _genFun.RunScript(Me, "ShowError('Warning','Batch Already Exist');", True)
-                        CType(_btnAdd.FindControl("txtBatchNo"), HtmlInputText).Focus()
+                        CType(_footer.FindControl("txtBatchNo"), HtmlInputText).Focus()
                         Exit Sub
                     End If
 
@@ -786,10 +781,10 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     ' In edit mode the DataRow fetched from the table is updated in place by the
                     ' assignments below. Otherwise a new row is numbered N + 1 and starts unsaved
                     ' with no document number.
-                    If _dtRepeater.Select("SlNo='" & CType(_btnAdd.FindControl("hdnSlno"), HtmlInputHidden).Value.Trim & "' AND Removed<>1 ").Count <> 0 And hdnMode.Value = "E" Then
+                    If _dtRepeater.Select("SlNo='" & CType(_footer.FindControl("hdnSlno"), HtmlInputHidden).Value.Trim & "' AND Removed<>1 ").Count <> 0 And hdnMode.Value = "E" Then
                         ' Edit mode lasts for a single add.
                         hdnMode.Value = ""
-                        _drwrow = _dtRepeater.Select("SlNo='" & CType(_btnAdd.FindControl("hdnSlno"), HtmlInputHidden).Value & "'").FirstOrDefault
+                        _drwrow = _dtRepeater.Select("SlNo='" & CType(_footer.FindControl("hdnSlno"), HtmlInputHidden).Value & "'").FirstOrDefault
 
                     Else
                         _drwrow = _dtRepeater.NewRow
@@ -804,39 +799,37 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
                     End If
 
-                    _drwrow.Item("Supplier") = CType(_btnAdd.FindControl("txtSupplier"), HtmlInputText).Value
-                    _drwrow.Item("SupplierCode") = CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value
-                    _drwrow.Item("BatchNo") = CType(_btnAdd.FindControl("txtBatchNo"), HtmlInputText).Value
-                    _drwrow.Item("ExpDate") = CType(_btnAdd.FindControl("txtExpDate"), HtmlInputText).Value
-                    _drwrow.Item("Qty") = CType(_btnAdd.FindControl("txtQty"), HtmlInputText).Value
-                    _drwrow.Item("RateUnit") = CType(_btnAdd.FindControl("ddlRateUnit"), DropDownList).SelectedItem.Text
-                    _drwrow.Item("RateUnitID") = CType(_btnAdd.FindControl("ddlRateUnit"), DropDownList).SelectedValue
-                    _drwrow.Item("Rate") = CType(_btnAdd.FindControl("txtRate"), HtmlInputText).Value
-                    _drwrow.Item("MrpUnit") = CType(_btnAdd.FindControl("ddlMrpUnit"), DropDownList).SelectedItem.Text
-                    _drwrow.Item("MrpUnitID") = CType(_btnAdd.FindControl("ddlMrpUnit"), DropDownList).SelectedValue
-                    _drwrow.Item("OriginalMrp") = CType(_btnAdd.FindControl("txtOriginalMrp"), HtmlInputText).Value
-                    _drwrow.Item("Mrp") = CType(_btnAdd.FindControl("txtMrp"), HtmlInputText).Value
-                    _drwrow.Item("Tax") = CType(_btnAdd.FindControl("txtTax"), HtmlInputText).Value
-                    _drwrow.Item("TaxId") = CType(_btnAdd.FindControl("hidFtaxTypeCode"), HtmlInputHidden).Value
-                    _drwrow.Item("PurTaxPer") = CType(_btnAdd.FindControl("hidFPurTaxPer"), HtmlInputHidden).Value
-                    _drwrow.Item("SalTaxPer") = CType(_btnAdd.FindControl("hidFSaleTaxPer"), HtmlInputHidden).Value
-                    _drwrow.Item("MrpTaxPer") = CType(_btnAdd.FindControl("hidFMrpTaxPer"), HtmlInputHidden).Value
-                    _drwrow.Item("TaxAlias") = CType(_btnAdd.FindControl("hidFAlias"), HtmlInputHidden).Value
-                    _drwrow.Item("FreeQtyTaxReq") = CType(_btnAdd.FindControl("hidFFreeQtyTaxRequired"), HtmlInputHidden).Value
+                    _drwrow.Item("Supplier") = CType(_footer.FindControl("txtSupplier"), HtmlInputText).Value
+                    _drwrow.Item("SupplierCode") = CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value
+                    _drwrow.Item("BatchNo") = CType(_footer.FindControl("txtBatchNo"), HtmlInputText).Value
+                    _drwrow.Item("ExpDate") = CType(_footer.FindControl("txtExpDate"), HtmlInputText).Value
+                    _drwrow.Item("Qty") = CType(_footer.FindControl("txtQty"), HtmlInputText).Value
+                    _drwrow.Item("RateUnit") = CType(_footer.FindControl("ddlRateUnit"), DropDownList).SelectedItem.Text
+                    _drwrow.Item("RateUnitID") = CType(_footer.FindControl("ddlRateUnit"), DropDownList).SelectedValue
+                    _drwrow.Item("Rate") = CType(_footer.FindControl("txtRate"), HtmlInputText).Value
+                    _drwrow.Item("MrpUnit") = CType(_footer.FindControl("ddlMrpUnit"), DropDownList).SelectedItem.Text
+                    _drwrow.Item("MrpUnitID") = CType(_footer.FindControl("ddlMrpUnit"), DropDownList).SelectedValue
+                    _drwrow.Item("OriginalMrp") = CType(_footer.FindControl("txtOriginalMrp"), HtmlInputText).Value
+                    _drwrow.Item("Mrp") = CType(_footer.FindControl("txtMrp"), HtmlInputText).Value
+                    _drwrow.Item("Tax") = CType(_footer.FindControl("txtTax"), HtmlInputText).Value
+                    _drwrow.Item("TaxId") = CType(_footer.FindControl("hidFtaxTypeCode"), HtmlInputHidden).Value
+                    _drwrow.Item("PurTaxPer") = CType(_footer.FindControl("hidFPurTaxPer"), HtmlInputHidden).Value
+                    _drwrow.Item("SalTaxPer") = CType(_footer.FindControl("hidFSaleTaxPer"), HtmlInputHidden).Value
+                    _drwrow.Item("MrpTaxPer") = CType(_footer.FindControl("hidFMrpTaxPer"), HtmlInputHidden).Value
+                    _drwrow.Item("TaxAlias") = CType(_footer.FindControl("hidFAlias"), HtmlInputHidden).Value
+                    _drwrow.Item("FreeQtyTaxReq") = CType(_footer.FindControl("hidFFreeQtyTaxRequired"), HtmlInputHidden).Value
 
-                    _drwrow.Item("ISEDITABLE") = CType(_btnAdd.FindControl("hidFootEditable"), HtmlInputHidden).Value
+                    _drwrow.Item("ISEDITABLE") = CType(_footer.FindControl("hidFootEditable"), HtmlInputHidden).Value
                     ' A row added or edited here carries a stock quantity of 0.
                     _drwrow.Item("STOCKQTY") = 0
 
                     ' A row from NewRow has an SlNo not yet in the table and is appended here. An
                     ' edited row already belongs to the table and needs no add.
-                    If _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' AND Removed=1").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Then
+                    If _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' AND Removed=1").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Then
                         _dtRepeater.Rows.Add((_drwrow))
-                    ElseIf _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_btnAdd.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'  AND Removed=1").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Then
+                    ElseIf _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'  AND Removed=1").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Then
                         _dtRepeater.Rows.Add((_drwrow))
                     End If
-
-                    _btnAdd = Nothing
 
                     ' Rebinding also resets the footer to item defaults in
                     ' rptSupplier_ItemDataBound.
@@ -855,35 +848,34 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     For I = 0 To rptSupplier.Items.Count - 1
                         slno = CType(_rptItem.Items(I).FindControl("lblSlNo"), Label).Text
                         If e.CommandArgument = slno Then
-                            Dim _btnEdit As Control = rptSupplier.Controls(rptSupplier.Controls.Count - 1).Controls(0)
-                            CType(_btnEdit.FindControl("hdnSlno"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("lblSlNo"), Label).Text
-                            CType(_btnEdit.FindControl("txtSupplier"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblSupplier"), Label).Text
-                            CType(_btnEdit.FindControl("hdnSuppCode"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hdnSupplierCode"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("txtBatchNo"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblBatchNo"), Label).Text
+                            Dim _footer As Control = rptSupplier.Controls(rptSupplier.Controls.Count - 1).Controls(0)
+                            CType(_footer.FindControl("hdnSlno"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("lblSlNo"), Label).Text
+                            CType(_footer.FindControl("txtSupplier"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblSupplier"), Label).Text
+                            CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hdnSupplierCode"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("txtBatchNo"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblBatchNo"), Label).Text
                             Dim ExpDate As String = CType(rptSupplier.Items(I).FindControl("lblExpDate"), Label).Text.Trim
-                            CType(_btnEdit.FindControl("txtExpDate"), HtmlInputText).Value = ExpDate
-                            CType(_btnEdit.FindControl("txtQty"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblQty"), Label).Text
-                            CType(_btnEdit.FindControl("ddlRateUnit"), DropDownList).SelectedValue = CType(rptSupplier.Items(I).FindControl("hdnRateUnit"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("txtRate"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblRate"), Label).Text
-                            CType(_btnEdit.FindControl("ddlMrpUnit"), DropDownList).SelectedValue = CType(rptSupplier.Items(I).FindControl("hdnMrpUnit"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("txtOriginalMrp"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblOriginalMrp"), Label).Text
-                            CType(_btnEdit.FindControl("txtMrp"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblMrp"), Label).Text
-                            CType(_btnEdit.FindControl("txtTax"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblTax"), Label).Text
-                            CType(_btnEdit.FindControl("hidFtaxTypeCode"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hdnTaxcode"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("hidFPurTaxPer"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidPurTaxPer"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("hidFSaleTaxPer"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidSaleTaxPer"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("hidFMrpTaxPer"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidMrpTaxPer"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("hidFAlias"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidAlias"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("hidFFreeQtyTaxRequired"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidFreeQtyTaxRequired"), HtmlInputHidden).Value
-                            CType(_btnEdit.FindControl("hidFootEditable"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidEditable"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("txtExpDate"), HtmlInputText).Value = ExpDate
+                            CType(_footer.FindControl("txtQty"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblQty"), Label).Text
+                            CType(_footer.FindControl("ddlRateUnit"), DropDownList).SelectedValue = CType(rptSupplier.Items(I).FindControl("hdnRateUnit"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("txtRate"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblRate"), Label).Text
+                            CType(_footer.FindControl("ddlMrpUnit"), DropDownList).SelectedValue = CType(rptSupplier.Items(I).FindControl("hdnMrpUnit"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("txtOriginalMrp"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblOriginalMrp"), Label).Text
+                            CType(_footer.FindControl("txtMrp"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblMrp"), Label).Text
+                            CType(_footer.FindControl("txtTax"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblTax"), Label).Text
+                            CType(_footer.FindControl("hidFtaxTypeCode"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hdnTaxcode"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("hidFPurTaxPer"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidPurTaxPer"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("hidFSaleTaxPer"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidSaleTaxPer"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("hidFMrpTaxPer"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidMrpTaxPer"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("hidFAlias"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidAlias"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("hidFFreeQtyTaxRequired"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidFreeQtyTaxRequired"), HtmlInputHidden).Value
+                            CType(_footer.FindControl("hidFootEditable"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hidEditable"), HtmlInputHidden).Value
                             ' Quantity is locked when the row's stock quantity is non-zero and
                             ' differs from the entered quantity. Qty 100 with stock 60 is locked;
                             ' stock 0 or 100 leaves it editable.
                             If CType(rptSupplier.Items(I).FindControl("lblStockQty"), Label).Text <> 0 And CDbl(CType(rptSupplier.Items(I).FindControl("lblQty"), Label).Text) <> CDbl(CType(rptSupplier.Items(I).FindControl("lblStockQty"), Label).Text) Then
-                                CType(_btnEdit.FindControl("txtQty"), HtmlInputText).Disabled = True
-                            Else : CType(_btnEdit.FindControl("txtQty"), HtmlInputText).Disabled = False
+                                CType(_footer.FindControl("txtQty"), HtmlInputText).Disabled = True
+                            Else : CType(_footer.FindControl("txtQty"), HtmlInputText).Disabled = False
                             End If
-                            _btnEdit = Nothing
                         End If
                     Next
                     _rptItem = Nothing
@@ -893,15 +885,14 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                 ' keep their values. With hdnSlno cleared, a later AddRow matches no existing row
                 ' and adds a new one.
                 Case "ClearItem"
-                    Dim _btnEdit As Control = rptSupplier.Controls(rptSupplier.Controls.Count - 1).Controls(0)
-                    CType(_btnEdit.FindControl("hdnSlno"), HtmlInputHidden).Value = ""
-                    CType(_btnEdit.FindControl("txtSupplier"), HtmlInputText).Value = ""
-                    CType(_btnEdit.FindControl("hdnSuppCode"), HtmlInputHidden).Value = ""
-                    CType(_btnEdit.FindControl("txtBatchNo"), HtmlInputText).Value = ""
-                    CType(_btnEdit.FindControl("txtQty"), HtmlInputText).Value = ""
-                    CType(_btnEdit.FindControl("txtTax"), HtmlInputText).Value = ""
-                    CType(_btnEdit.FindControl("hidFtaxTypeCode"), HtmlInputHidden).Value = ""
-                    _btnEdit = Nothing
+                    Dim _footer As Control = rptSupplier.Controls(rptSupplier.Controls.Count - 1).Controls(0)
+                    CType(_footer.FindControl("hdnSlno"), HtmlInputHidden).Value = ""
+                    CType(_footer.FindControl("txtSupplier"), HtmlInputText).Value = ""
+                    CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value = ""
+                    CType(_footer.FindControl("txtBatchNo"), HtmlInputText).Value = ""
+                    CType(_footer.FindControl("txtQty"), HtmlInputText).Value = ""
+                    CType(_footer.FindControl("txtTax"), HtmlInputText).Value = ""
+                    CType(_footer.FindControl("hidFtaxTypeCode"), HtmlInputHidden).Value = ""
             End Select
 
 
