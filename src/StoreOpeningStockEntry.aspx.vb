@@ -714,8 +714,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     End If
 
 
-                    Dim _RptSupplierItem As Repeater = Me.rptSupplier
-
                     _dtRepeater.Clear()
 
                     ' Every current row is copied, removed ones included, and numbered 1..N in
@@ -728,44 +726,42 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                         ID = ID + 1
                         _drwrow.Item("SlNo") = ID
 
-                        _drwrow.Item("Supplier") = CType(_RptSupplierItem.Items(i).FindControl("lblSupplier"), Label).Text
+                        _drwrow.Item("Supplier") = CType(rptSupplier.Items(i).FindControl("lblSupplier"), Label).Text
 
-                        _drwrow.Item("SupplierCode") = CType(_RptSupplierItem.Items(i).FindControl("hdnSupplierCode"), HtmlInputHidden).Value
-                        _drwrow.Item("BatchNo") = CType(_RptSupplierItem.Items(i).FindControl("lblBatchNo"), Label).Text
-                        _drwrow.Item("ExpDate") = CType(_RptSupplierItem.Items(i).FindControl("lblExpDate"), Label).Text
-                        _drwrow.Item("Qty") = CType(_RptSupplierItem.Items(i).FindControl("lblQty"), Label).Text
-                        _drwrow.Item("RateUnit") = CType(_RptSupplierItem.Items(i).FindControl("lblRateUnit"), Label).Text
-                        _drwrow.Item("RateUnitID") = CType(_RptSupplierItem.Items(i).FindControl("hdnRateUnit"), HtmlInputHidden).Value
-                        _drwrow.Item("Rate") = CType(_RptSupplierItem.Items(i).FindControl("lblRate"), Label).Text
-                        _drwrow.Item("MrpUnit") = CType(_RptSupplierItem.Items(i).FindControl("lblMrpUnit"), Label).Text
-                        _drwrow.Item("MrpUnitID") = CType(_RptSupplierItem.Items(i).FindControl("hdnMrpUnit"), HtmlInputHidden).Value
-                        _drwrow.Item("OriginalMrp") = CType(_RptSupplierItem.Items(i).FindControl("lblOriginalMrp"), Label).Text
-                        _drwrow.Item("Mrp") = CType(_RptSupplierItem.Items(i).FindControl("lblMrp"), Label).Text
-                        _drwrow.Item("Tax") = CType(_RptSupplierItem.Items(i).FindControl("lblTax"), Label).Text
-                        _drwrow.Item("TaxId") = CType(_RptSupplierItem.Items(i).FindControl("hdnTaxcode"), HtmlInputHidden).Value
-                        _drwrow.Item("PurTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidPurTaxPer"), HtmlInputHidden).Value
-                        _drwrow.Item("SalTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidSaleTaxPer"), HtmlInputHidden).Value
-                        _drwrow.Item("MrpTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidMrpTaxPer"), HtmlInputHidden).Value
-                        _drwrow.Item("TaxAlias") = CType(_RptSupplierItem.Items(i).FindControl("hidAlias"), HtmlInputHidden).Value
-                        _drwrow.Item("FreeQtyTaxReq") = CType(_RptSupplierItem.Items(i).FindControl("hidFreeQtyTaxRequired"), HtmlInputHidden).Value
+                        _drwrow.Item("SupplierCode") = CType(rptSupplier.Items(i).FindControl("hdnSupplierCode"), HtmlInputHidden).Value
+                        _drwrow.Item("BatchNo") = CType(rptSupplier.Items(i).FindControl("lblBatchNo"), Label).Text
+                        _drwrow.Item("ExpDate") = CType(rptSupplier.Items(i).FindControl("lblExpDate"), Label).Text
+                        _drwrow.Item("Qty") = CType(rptSupplier.Items(i).FindControl("lblQty"), Label).Text
+                        _drwrow.Item("RateUnit") = CType(rptSupplier.Items(i).FindControl("lblRateUnit"), Label).Text
+                        _drwrow.Item("RateUnitID") = CType(rptSupplier.Items(i).FindControl("hdnRateUnit"), HtmlInputHidden).Value
+                        _drwrow.Item("Rate") = CType(rptSupplier.Items(i).FindControl("lblRate"), Label).Text
+                        _drwrow.Item("MrpUnit") = CType(rptSupplier.Items(i).FindControl("lblMrpUnit"), Label).Text
+                        _drwrow.Item("MrpUnitID") = CType(rptSupplier.Items(i).FindControl("hdnMrpUnit"), HtmlInputHidden).Value
+                        _drwrow.Item("OriginalMrp") = CType(rptSupplier.Items(i).FindControl("lblOriginalMrp"), Label).Text
+                        _drwrow.Item("Mrp") = CType(rptSupplier.Items(i).FindControl("lblMrp"), Label).Text
+                        _drwrow.Item("Tax") = CType(rptSupplier.Items(i).FindControl("lblTax"), Label).Text
+                        _drwrow.Item("TaxId") = CType(rptSupplier.Items(i).FindControl("hdnTaxcode"), HtmlInputHidden).Value
+                        _drwrow.Item("PurTaxPer") = CType(rptSupplier.Items(i).FindControl("hidPurTaxPer"), HtmlInputHidden).Value
+                        _drwrow.Item("SalTaxPer") = CType(rptSupplier.Items(i).FindControl("hidSaleTaxPer"), HtmlInputHidden).Value
+                        _drwrow.Item("MrpTaxPer") = CType(rptSupplier.Items(i).FindControl("hidMrpTaxPer"), HtmlInputHidden).Value
+                        _drwrow.Item("TaxAlias") = CType(rptSupplier.Items(i).FindControl("hidAlias"), HtmlInputHidden).Value
+                        _drwrow.Item("FreeQtyTaxReq") = CType(rptSupplier.Items(i).FindControl("hidFreeQtyTaxRequired"), HtmlInputHidden).Value
 
-                        _drwrow.Item("ITC_DOCNO") = CType(_RptSupplierItem.Items(i).FindControl("hdnDocNo"), HtmlInputHidden).Value
+                        _drwrow.Item("ITC_DOCNO") = CType(rptSupplier.Items(i).FindControl("hdnDocNo"), HtmlInputHidden).Value
 
-                        _drwrow.Item("Removed") = CType(_RptSupplierItem.Items(i).FindControl("hidRemoved"), HtmlInputHidden).Value
-                        _drwrow.Item("Saved") = CType(_RptSupplierItem.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
+                        _drwrow.Item("Removed") = CType(rptSupplier.Items(i).FindControl("hidRemoved"), HtmlInputHidden).Value
+                        _drwrow.Item("Saved") = CType(rptSupplier.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
 
-                        _drwrow.Item("STOCKQTY") = CType(_RptSupplierItem.Items(i).FindControl("lblStockQty"), Label).Text
+                        _drwrow.Item("STOCKQTY") = CType(rptSupplier.Items(i).FindControl("lblStockQty"), Label).Text
 
 
-                        _drwrow.Item("ISEDITABLE") = CType(_RptSupplierItem.Items(i).FindControl("hidEditable"), HtmlInputHidden).Value
+                        _drwrow.Item("ISEDITABLE") = CType(rptSupplier.Items(i).FindControl("hidEditable"), HtmlInputHidden).Value
 
                         If _drwrow.Item("Removed") <> 1 Then
                         End If
                         _dtRepeater.Rows.Add((_drwrow))
 
                     Next
-
-                    _RptSupplierItem = Nothing
 
                     ' A supplier and batch pair may appear only once. The row being edited is
                     ' excluded through its SlNo. A new entry has an empty hdnSlno, which matches
@@ -843,10 +839,9 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                 ' replaced on the next AddRow.
                 Case "EditItem"
                     hdnMode.Value = "E"
-                    Dim _rptItem As Repeater = Me.rptSupplier
                     Dim slno As String
                     For I = 0 To rptSupplier.Items.Count - 1
-                        slno = CType(_rptItem.Items(I).FindControl("lblSlNo"), Label).Text
+                        slno = CType(rptSupplier.Items(I).FindControl("lblSlNo"), Label).Text
                         If e.CommandArgument = slno Then
                             Dim _footer As Control = rptSupplier.Controls(rptSupplier.Controls.Count - 1).Controls(0)
                             CType(_footer.FindControl("hdnSlno"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("lblSlNo"), Label).Text
@@ -878,7 +873,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                             End If
                         End If
                     Next
-                    _rptItem = Nothing
                     ' Exit Sub inside Try still runs the Finally block.
                     Exit Sub
                 ' Only supplier, batch, quantity and tax are blanked. Expiry, rates, MRP and units
@@ -905,57 +899,55 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     Dim lblStatus As String
 
 
-                    Dim _RptSupplierItem As Repeater = Me.rptSupplier
-
                     _dtRepeater.Clear()
 
                     ID = 0
 
                     For i = 0 To rptSupplier.Items.Count - 1
 
-                        lblDocumentNo = CType(_RptSupplierItem.Items(i).FindControl("lblSlNo"), Label).Text
-                        lblStatus = CType(_RptSupplierItem.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
+                        lblDocumentNo = CType(rptSupplier.Items(i).FindControl("lblSlNo"), Label).Text
+                        lblStatus = CType(rptSupplier.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
 
-                        If e.CommandArgument <> CType(_RptSupplierItem.Items(i).FindControl("hdnDocNo"), HtmlInputHidden).Value Or CType(_RptSupplierItem.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value = 1 Then
+                        If e.CommandArgument <> CType(rptSupplier.Items(i).FindControl("hdnDocNo"), HtmlInputHidden).Value Or CType(rptSupplier.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value = 1 Then
                             _drwrow = _dtRepeater.NewRow
 
-                            _drwrow.Item("Supplier") = CType(_RptSupplierItem.Items(i).FindControl("lblSupplier"), Label).Text
+                            _drwrow.Item("Supplier") = CType(rptSupplier.Items(i).FindControl("lblSupplier"), Label).Text
 
-                            _drwrow.Item("SupplierCode") = CType(_RptSupplierItem.Items(i).FindControl("hdnSupplierCode"), HtmlInputHidden).Value
-                            _drwrow.Item("BatchNo") = CType(_RptSupplierItem.Items(i).FindControl("lblBatchNo"), Label).Text
-                            _drwrow.Item("ExpDate") = CType(_RptSupplierItem.Items(i).FindControl("lblExpDate"), Label).Text
-                            _drwrow.Item("Qty") = CType(_RptSupplierItem.Items(i).FindControl("lblQty"), Label).Text
-                            _drwrow.Item("RateUnit") = CType(_RptSupplierItem.Items(i).FindControl("lblRateUnit"), Label).Text
-                            _drwrow.Item("RateUnitID") = CType(_RptSupplierItem.Items(i).FindControl("hdnRateUnit"), HtmlInputHidden).Value
-                            _drwrow.Item("Rate") = CType(_RptSupplierItem.Items(i).FindControl("lblRate"), Label).Text
-                            _drwrow.Item("MrpUnit") = CType(_RptSupplierItem.Items(i).FindControl("lblMrpUnit"), Label).Text
-                            _drwrow.Item("MrpUnitID") = CType(_RptSupplierItem.Items(i).FindControl("hdnMrpUnit"), HtmlInputHidden).Value
-                            _drwrow.Item("OriginalMrp") = CType(_RptSupplierItem.Items(i).FindControl("lblOriginalMrp"), Label).Text
-                            _drwrow.Item("Mrp") = CType(_RptSupplierItem.Items(i).FindControl("lblMrp"), Label).Text
-                            _drwrow.Item("Tax") = CType(_RptSupplierItem.Items(i).FindControl("lblTax"), Label).Text
-                            _drwrow.Item("TaxId") = CType(_RptSupplierItem.Items(i).FindControl("hdnTaxcode"), HtmlInputHidden).Value
-                            _drwrow.Item("PurTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidPurTaxPer"), HtmlInputHidden).Value
-                            _drwrow.Item("SalTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidSaleTaxPer"), HtmlInputHidden).Value
-                            _drwrow.Item("MrpTaxPer") = CType(_RptSupplierItem.Items(i).FindControl("hidMrpTaxPer"), HtmlInputHidden).Value
-                            _drwrow.Item("TaxAlias") = CType(_RptSupplierItem.Items(i).FindControl("hidAlias"), HtmlInputHidden).Value
-                            _drwrow.Item("FreeQtyTaxReq") = CType(_RptSupplierItem.Items(i).FindControl("hidFreeQtyTaxRequired"), HtmlInputHidden).Value
-                            _drwrow.Item("ITC_DOCNO") = CType(_RptSupplierItem.Items(i).FindControl("hdnDocNo"), HtmlInputHidden).Value
-                            _drwrow.Item("Saved") = CType(_RptSupplierItem.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
-                            _drwrow.Item("ISEDITABLE") = CType(_RptSupplierItem.Items(i).FindControl("hidEditable"), HtmlInputHidden).Value
-                            If e.CommandArgument = CType(_RptSupplierItem.Items(i).FindControl("lblSlNo"), Label).Text Then
+                            _drwrow.Item("SupplierCode") = CType(rptSupplier.Items(i).FindControl("hdnSupplierCode"), HtmlInputHidden).Value
+                            _drwrow.Item("BatchNo") = CType(rptSupplier.Items(i).FindControl("lblBatchNo"), Label).Text
+                            _drwrow.Item("ExpDate") = CType(rptSupplier.Items(i).FindControl("lblExpDate"), Label).Text
+                            _drwrow.Item("Qty") = CType(rptSupplier.Items(i).FindControl("lblQty"), Label).Text
+                            _drwrow.Item("RateUnit") = CType(rptSupplier.Items(i).FindControl("lblRateUnit"), Label).Text
+                            _drwrow.Item("RateUnitID") = CType(rptSupplier.Items(i).FindControl("hdnRateUnit"), HtmlInputHidden).Value
+                            _drwrow.Item("Rate") = CType(rptSupplier.Items(i).FindControl("lblRate"), Label).Text
+                            _drwrow.Item("MrpUnit") = CType(rptSupplier.Items(i).FindControl("lblMrpUnit"), Label).Text
+                            _drwrow.Item("MrpUnitID") = CType(rptSupplier.Items(i).FindControl("hdnMrpUnit"), HtmlInputHidden).Value
+                            _drwrow.Item("OriginalMrp") = CType(rptSupplier.Items(i).FindControl("lblOriginalMrp"), Label).Text
+                            _drwrow.Item("Mrp") = CType(rptSupplier.Items(i).FindControl("lblMrp"), Label).Text
+                            _drwrow.Item("Tax") = CType(rptSupplier.Items(i).FindControl("lblTax"), Label).Text
+                            _drwrow.Item("TaxId") = CType(rptSupplier.Items(i).FindControl("hdnTaxcode"), HtmlInputHidden).Value
+                            _drwrow.Item("PurTaxPer") = CType(rptSupplier.Items(i).FindControl("hidPurTaxPer"), HtmlInputHidden).Value
+                            _drwrow.Item("SalTaxPer") = CType(rptSupplier.Items(i).FindControl("hidSaleTaxPer"), HtmlInputHidden).Value
+                            _drwrow.Item("MrpTaxPer") = CType(rptSupplier.Items(i).FindControl("hidMrpTaxPer"), HtmlInputHidden).Value
+                            _drwrow.Item("TaxAlias") = CType(rptSupplier.Items(i).FindControl("hidAlias"), HtmlInputHidden).Value
+                            _drwrow.Item("FreeQtyTaxReq") = CType(rptSupplier.Items(i).FindControl("hidFreeQtyTaxRequired"), HtmlInputHidden).Value
+                            _drwrow.Item("ITC_DOCNO") = CType(rptSupplier.Items(i).FindControl("hdnDocNo"), HtmlInputHidden).Value
+                            _drwrow.Item("Saved") = CType(rptSupplier.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
+                            _drwrow.Item("ISEDITABLE") = CType(rptSupplier.Items(i).FindControl("hidEditable"), HtmlInputHidden).Value
+                            If e.CommandArgument = CType(rptSupplier.Items(i).FindControl("lblSlNo"), Label).Text Then
                                 _drwrow.Item("Removed") = 1
                                 _drwrow.Item("slno") = 0
                             Else
-                                _drwrow.Item("Removed") = CType(_RptSupplierItem.Items(i).FindControl("hidRemoved"), HtmlInputHidden).Value
+                                _drwrow.Item("Removed") = CType(rptSupplier.Items(i).FindControl("hidRemoved"), HtmlInputHidden).Value
                                 If _drwrow.Item("Removed") = 0 Then
                                     ID = ID + 1
                                     _drwrow.Item("slno") = ID
                                 End If
                             End If
 
-                            _drwrow.Item("Saved") = CType(_RptSupplierItem.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
+                            _drwrow.Item("Saved") = CType(rptSupplier.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
 
-                            _drwrow.Item("STOCKQTY") = CType(_RptSupplierItem.Items(i).FindControl("lblStockQty"), Label).Text
+                            _drwrow.Item("STOCKQTY") = CType(rptSupplier.Items(i).FindControl("lblStockQty"), Label).Text
 
                             If _drwrow.Item("Removed") <> 1 Then
                             End If
@@ -971,8 +963,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     ' totals.
                     lblStock.Text = OpStock
                     lblValue.Text = String.Format("{0:F" & ADecimal & "}", OpValue)
-
-                    _RptSupplierItem = Nothing
             End Select
         Catch ex As Exception
             Dim _genFun As New GenFunction
