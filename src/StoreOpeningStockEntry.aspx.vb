@@ -44,14 +44,13 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                 hdnPack.Value = 0
                 hdnBatchReqd.Value = ""
 
-                txtOpeningDate.Text = New GenFunction().GetDateString(DateTime.Now, "dd/MM/yyyy")
+                txtOpeningDate.Text = _genFun.GetDateString(DateTime.Now, "dd/MM/yyyy")
                 ' Must run before BindRepeaters. It sets the item labels and hidden defaults that
                 ' the footer reads in rptSupplier_ItemDataBound, and its empty bind guarantees a
                 ' footer even when no stock is saved.
                 FillItemDetails(Request("ItemId"))
                 BindRepeaters()
 
-                Dim _PharmacyStoreBLL As New PharmacyStoreBLL
                 ' This check runs after binding because EnableControls and DisableControls reach
                 ' the footer row, which exists only once the repeater is bound.
                 Dim _dtResult = _PharmacyStoreBLL.CheckMonthlyProcessDate(Session("StoreCounter"))
@@ -87,7 +86,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
         Catch ex As Exception
             ' Exceptions are logged and swallowed, so the page still renders with whatever was set
             ' before the failure.
-            Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & _
                    ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
@@ -169,11 +167,9 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
         'Opening Stock
 
         Try
-            Dim _dtTobeServed As DataTable = (New PharmacyStoreBLL).GetOpeningStock(Request("ItemId"), Session("StoreCounter"))
+            Dim _dtTobeServed As DataTable = _PharmacyStoreBLL.GetOpeningStock(Request("ItemId"), Session("StoreCounter"))
             If Not IsNothing(_dtTobeServed) Then
                 If _dtTobeServed.Rows.Count > 0 Then
-
-                    Dim _genFun As New GenFunction
 
                     ' The displayed opening date becomes the document date of the first saved row.
                     txtOpeningDate.Text = _genFun.GetDateString(CDate(_dtTobeServed.Rows(0).Item("ITD_DOCDT")), "dd/MM/yyyy")
@@ -202,15 +198,13 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
                 ' Runs whenever the query returned a table, even with zero rows, so BatchRequired
                 ' is sent for new items too.
-                hdnBatchReqd.Value = (New PharmacyStoreBLL).GetBatchRequired(Request("ItemId"))
+                hdnBatchReqd.Value = _PharmacyStoreBLL.GetBatchRequired(Request("ItemId"))
 
                 _genFun.RunScript(Me, "BatchRequired('" & hdnBatchReqd.Value & "');", True)
 
             End If
 
         Catch ex As Exception
-            Dim _genFun As New GenFunction
-
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & _
                    ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
 
@@ -219,8 +213,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
 
     Protected Sub btSave_Click(sender As Object, e As EventArgs) Handles btSave.Click
-        Dim _PharmacyStoreBLL As New PharmacyStoreBLL
-
         Try
             Dim _realDate As Date
             Dim _realDate_ As Date
@@ -249,7 +241,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     If hdnBatchReqd.Value = "Y" And CType(rptSupplier.Items(i).FindControl("lblExpDate"), Label).Text.Length <> 0 Then
                         Expdate = CType(rptSupplier.Items(i).FindControl("lblExpDate"), Label).Text
                     Else
-                        Dim _genFun As New GenFunction
                         Expdate = _genFun.GetDateString(DateTime.Now.AddYears(10), "dd/MM/yyyy")
 
                     End If
@@ -343,7 +334,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
             ' When every row is skipped or the grid is empty, nothing is sent and a warning is
             ' shown.
             If lstOpStock.Count > 0 Then
-                result = (New PharmacyStoreBLL).SaveOpeningStock(lstOpStock)
+                result = _PharmacyStoreBLL.SaveOpeningStock(lstOpStock)
                 ' Only a Boolean result shows a message. Any other return shows nothing.
                 If TypeOf (result) Is Boolean Then
                     If result Then
@@ -357,7 +348,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
             End If
 
         Catch ex As Exception
-            Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & _
                    ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             _genFun.RunScript(Me, "ShowError('Error','There is an Error')", False)
@@ -369,8 +359,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
     ''' from the request, not from ItemCode.
     ''' </summary>
     Public Sub FillItemDetails(ByVal ItemCode As String)
-        Dim _PharmacyStoreBLL = New PharmacyStoreBLL
-
         Dim _dtValues = _PharmacyStoreBLL.GetInventorySettingsForHospital()
 
 
@@ -393,7 +381,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
         Dim _dtItemDet = New DataTable
 
 
-        _dtItemDet = Me._PharmacyStoreBLL.GetItemsByStore(Session("StoreCounter"), ItemCode, "")
+        _dtItemDet = _PharmacyStoreBLL.GetItemsByStore(Session("StoreCounter"), ItemCode, "")
 
         If _dtItemDet.Rows.Count > 0 Then
 
@@ -558,7 +546,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
             rptSupplier.DataSource = _dtRepeater
             rptSupplier.DataBind()
         Catch ex As Exception
-            Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & _
          ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
@@ -965,7 +952,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     lblValue.Text = String.Format("{0:F" & ADecimal & "}", OpValue)
             End Select
         Catch ex As Exception
-            Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & _
                    ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
 
@@ -985,7 +971,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
     ''' decimal fields are set on postbacks that skip FillItemDetails.
     ''' </summary>
     Protected Sub rptSupplier_ItemDataBound(sender As Object, e As RepeaterItemEventArgs) Handles rptSupplier.ItemDataBound
-        Dim _PharmacyStoreBLL As New PharmacyStoreBLL
         Dim _dtValues = _PharmacyStoreBLL.GetInventorySettingsForHospital()
         If _dtValues.Rows.Count > 0 Then
             InveDecimal = _dtValues.Rows(0).Item("HON_INVENTORYDECIMAL")
@@ -1045,7 +1030,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
             CType(e.Item.FindControl("ddlMrpUnit"), DropDownList).SelectedValue = hdnMrpType.Value
             CType(e.Item.FindControl("txtOriginalMrp"), HtmlInputText).Value = hdnOriginalMrp.Value
             CType(e.Item.FindControl("txtMrp"), HtmlInputText).Value = hdnMrp.Value
-            Dim _genFun As New GenFunction
             CType(e.Item.FindControl("txtExpDate"), HtmlInputText).Value = _genFun.GetDateString(DateTime.Now, "dd/MM/yyyy")
 
         End If
@@ -1060,12 +1044,11 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
         If IsDBNull(ObjDate) Then
             Return ""
         Else
-            Dim _genFun As New GenFunction
             If TypeOf (ObjDate) Is DateTime Then
                 dateResult = ObjDate
 
             Else
-                If Not (Me._genFun.ConvertToDate(ObjDate, dateResult, "dd/MM/yyyy")) Then
+                If Not (_genFun.ConvertToDate(ObjDate, dateResult, "dd/MM/yyyy")) Then
                     Return ""
                 End If
             End If
@@ -1084,7 +1067,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
         If IsDBNull(ObjVal) = True Then
             Return 0
         Else
-            Dim _genfun As New GenFunction
             Return ObjVal
         End If
     End Function
@@ -1100,7 +1082,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
         ' The decimal settings are reloaded here because page fields start at zero on every
         ' request, and on a save postback FillItemDetails has not run.
-        Dim _dtValues = (New PharmacyStoreBLL).GetInventorySettingsForHospital()
+        Dim _dtValues = _PharmacyStoreBLL.GetInventorySettingsForHospital()
 
         If _dtValues.Rows.Count > 0 Then
             InveDecimal = _dtValues.Rows(0).Item("HON_INVENTORYDECIMAL")
