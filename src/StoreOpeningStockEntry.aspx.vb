@@ -185,10 +185,8 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     _SlColum.DefaultValue = ""
                     _dtTobeServed.Columns.Add(_SlColum)
 
-                    Dim SLNO As Integer
                     For intIndex As Integer = 0 To _dtTobeServed.Rows.Count - 1
-                        SLNO = intIndex + 1
-                        _dtTobeServed.Rows(intIndex).Item(_dtTobeServed.Columns.Count - 1) = SLNO
+                        _dtTobeServed.Rows(intIndex).Item(_dtTobeServed.Columns.Count - 1) = intIndex + 1
                     Next
 
                     rptSupplier.DataSource = _dtTobeServed
@@ -378,10 +376,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
         hdnCess.Value = _params.PSC_CESS
 
-        Dim _dtItemDet = New DataTable
-
-
-        _dtItemDet = _PharmacyStoreBLL.GetItemsByStore(Session("StoreCounter"), ItemCode, "")
+        Dim _dtItemDet = _PharmacyStoreBLL.GetItemsByStore(Session("StoreCounter"), ItemCode, "")
 
         If _dtItemDet.Rows.Count > 0 Then
 
@@ -562,7 +557,6 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
         Dim _dtRepeater As New DataTable
         Dim _drwrow As DataRow
         Dim ID As Integer = 0
-        Dim lblDocumentNo As String = ""
 
 
         Dim _expdate As Date
@@ -744,9 +738,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
                         _drwrow.Item("ISEDITABLE") = CType(rptSupplier.Items(i).FindControl("hidEditable"), HtmlInputHidden).Value
 
-                        If _drwrow.Item("Removed") <> 1 Then
-                        End If
-                        _dtRepeater.Rows.Add((_drwrow))
+                        _dtRepeater.Rows.Add(_drwrow)
 
                     Next
 
@@ -809,9 +801,9 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     ' A row from NewRow has an SlNo not yet in the table and is appended here. An
                     ' edited row already belongs to the table and needs no add.
                     If _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "' AND Removed=1").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Then
-                        _dtRepeater.Rows.Add((_drwrow))
+                        _dtRepeater.Rows.Add(_drwrow)
                     ElseIf _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Or _dtRepeater.Select("SupplierCode='" & CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value & "'  AND Removed=1").Count <> 0 And _dtRepeater.Select("SlNo='" & _drwrow.Item("SlNo") & "'").Count = 0 Then
-                        _dtRepeater.Rows.Add((_drwrow))
+                        _dtRepeater.Rows.Add(_drwrow)
                     End If
 
                     ' Rebinding also resets the footer to item defaults in
@@ -835,8 +827,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                             CType(_footer.FindControl("txtSupplier"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblSupplier"), Label).Text
                             CType(_footer.FindControl("hdnSuppCode"), HtmlInputHidden).Value = CType(rptSupplier.Items(I).FindControl("hdnSupplierCode"), HtmlInputHidden).Value
                             CType(_footer.FindControl("txtBatchNo"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblBatchNo"), Label).Text
-                            Dim ExpDate As String = CType(rptSupplier.Items(I).FindControl("lblExpDate"), Label).Text.Trim
-                            CType(_footer.FindControl("txtExpDate"), HtmlInputText).Value = ExpDate
+                            CType(_footer.FindControl("txtExpDate"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblExpDate"), Label).Text.Trim
                             CType(_footer.FindControl("txtQty"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblQty"), Label).Text
                             CType(_footer.FindControl("ddlRateUnit"), DropDownList).SelectedValue = CType(rptSupplier.Items(I).FindControl("hdnRateUnit"), HtmlInputHidden).Value
                             CType(_footer.FindControl("txtRate"), HtmlInputText).Value = CType(rptSupplier.Items(I).FindControl("lblRate"), Label).Text
@@ -883,17 +874,11 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                 ' SlNo 0. Other live rows are renumbered 1..k, and rows removed earlier keep an
                 ' empty SlNo.
                 Case "Delete"
-                    Dim lblStatus As String
-
-
                     _dtRepeater.Clear()
 
                     ID = 0
 
                     For i = 0 To rptSupplier.Items.Count - 1
-
-                        lblDocumentNo = CType(rptSupplier.Items(i).FindControl("lblSlNo"), Label).Text
-                        lblStatus = CType(rptSupplier.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
 
                         If e.CommandArgument <> CType(rptSupplier.Items(i).FindControl("hdnDocNo"), HtmlInputHidden).Value Or CType(rptSupplier.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value = 1 Then
                             _drwrow = _dtRepeater.NewRow
@@ -932,13 +917,9 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                                 End If
                             End If
 
-                            _drwrow.Item("Saved") = CType(rptSupplier.Items(i).FindControl("hidSaved"), HtmlInputHidden).Value
-
                             _drwrow.Item("STOCKQTY") = CType(rptSupplier.Items(i).FindControl("lblStockQty"), Label).Text
 
-                            If _drwrow.Item("Removed") <> 1 Then
-                            End If
-                            _dtRepeater.Rows.Add((_drwrow))
+                            _dtRepeater.Rows.Add(_drwrow)
                         End If
                     Next
                     _dtRepeater.AcceptChanges()
@@ -1013,11 +994,8 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                 End If
                 lblStock.Text = OpStock
 
-                Dim strResult As String
                 ' With ADecimal 2, a value of 500 shows as "500.00".
-                strResult = "{0:F" & ADecimal & "}"
-                strResult = String.Format(strResult, OpValue)
-                lblValue.Text = strResult
+                lblValue.Text = String.Format("{0:F" & ADecimal & "}", OpValue)
 
             End If
         End If
