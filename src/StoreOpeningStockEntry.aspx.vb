@@ -213,7 +213,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
     Protected Sub btSave_Click(sender As Object, e As EventArgs) Handles btSave.Click
         Try
             Dim _realDate As Date
-            Dim _realDate_ As Date
+            Dim _realExpDate As Date
             Dim _realDateResult As Date
             ' The opening date is validated once before any rows are read, so an invalid date
             ' saves nothing.
@@ -245,7 +245,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
 
                     If Expdate.Trim <> "" Then
 
-                        If Not _genFun.ConvertToDate(Expdate, _realDate_, "dd/MM/yyyy") Then
+                        If Not _genFun.ConvertToDate(Expdate, _realExpDate, "dd/MM/yyyy") Then
 
                             _genFun.RunScript(Me, "ShowError('Warning','Error in Expiry Date')", False)
                             Exit Sub
@@ -254,7 +254,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     End If
 
 
-                    objOpStock.ExpDate = _realDate_
+                    objOpStock.ExpDate = _realExpDate
 
                     ' Label text converts implicitly to Double. Non-numeric text throws, the Catch
                     ' logs it, shows an error and nothing is saved.
@@ -556,7 +556,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
     Protected Sub rptSupplier_ItemCommand(source As Object, e As RepeaterCommandEventArgs) Handles rptSupplier.ItemCommand
         Dim _dtRepeater As New DataTable
         Dim _drwrow As DataRow
-        Dim ID As Integer = 0
+        Dim _slNo As Integer = 0
 
 
         Dim _expdate As Date
@@ -704,8 +704,8 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                         _drwrow = _dtRepeater.NewRow
 
 
-                        ID = ID + 1
-                        _drwrow.Item("SlNo") = ID
+                        _slNo = _slNo + 1
+                        _drwrow.Item("SlNo") = _slNo
 
                         _drwrow.Item("Supplier") = CType(rptSupplier.Items(i).FindControl("lblSupplier"), Label).Text
 
@@ -764,8 +764,8 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                     Else
                         _drwrow = _dtRepeater.NewRow
 
-                        ID = ID + 1
-                        _drwrow.Item("SlNo") = ID
+                        _slNo = _slNo + 1
+                        _drwrow.Item("SlNo") = _slNo
 
 
                         _drwrow.Item("ITC_DOCNO") = ""
@@ -876,7 +876,7 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                 Case "Delete"
                     _dtRepeater.Clear()
 
-                    ID = 0
+                    _slNo = 0
 
                     For i = 0 To rptSupplier.Items.Count - 1
 
@@ -912,8 +912,8 @@ Partial Class PharmacyStore_StoreOpeningStockEntry
                             Else
                                 _drwrow.Item("Removed") = CType(rptSupplier.Items(i).FindControl("hidRemoved"), HtmlInputHidden).Value
                                 If _drwrow.Item("Removed") = 0 Then
-                                    ID = ID + 1
-                                    _drwrow.Item("slno") = ID
+                                    _slNo = _slNo + 1
+                                    _drwrow.Item("slno") = _slNo
                                 End If
                             End If
 
